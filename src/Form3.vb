@@ -10,21 +10,24 @@ Public Class Form3
         Dim Regedit As RegistryKey = Microsoft.WIN32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\")
         Dim values() As String = Regedit.GetValueNames()
         For Each Value As String In values
-            If Regedit.GetValue(Value).ToString.Contains(Environ("AppData")) Then
+            If RunPath(Regedit.GetValue(Value).ToString).IndexOf(Environ("AppData"), StringComparison.OrdinalIgnoreCase) >= 0 Then
                 For Each t As Object In GetObject("winmgmts:").ExecQuery("Select * from Win32_Process")
-                    ' Run values often wrap the path in quotes, so those are stripped before the
-                    ' substring match against the running executable's path.
-                    If t.ExecutablePath.ToString.Contains(Regedit.GetValue(Value).ToString.Replace("""", "")) Then
+                    ' Run values often wrap the path in quotes and follow it with arguments, so only
+                    ' the path is taken for the substring match against the running executable's path.
+                    If t.ExecutablePath.ToString.IndexOf(RunPath(Regedit.GetValue(Value).ToString), StringComparison.OrdinalIgnoreCase) >= 0 Then
                         If KillBot = True Then
                             Process.GetProcessById(t.ProcessID).Kill()
-                            ' Attributes are reset to Normal so a read-only or hidden file can
-                            ' still be deleted.
-                            SetAttr(t.ExecutablePath, FileAttribute.Normal)
-                            ' Kill returns before the process has exited; the pause gives it time
-                            ' to release its executable so deletion does not fail on a locked
-                            ' file.
-                            System.Threading.Thread.Sleep(1000)
-                            Kill(t.ExecutablePath)
+                            ' Another instance of the same file may have had it deleted already.
+                            If IO.File.Exists(t.ExecutablePath) Then
+                                ' Attributes are reset to Normal so a read-only or hidden file can
+                                ' still be deleted.
+                                SetAttr(t.ExecutablePath, FileAttribute.Normal)
+                                ' Kill returns before the process has exited; the pause gives it time
+                                ' to release its executable so deletion does not fail on a locked
+                                ' file.
+                                System.Threading.Thread.Sleep(1000)
+                                Kill(t.ExecutablePath)
+                            End If
                         End If
                         Msg += "[" & t.ProcessID & "] " & t.Caption & ": " & t.ExecutablePath & "[Software\Microsoft\Windows\CurrentVersion\Run\" & Value & "]" & vbCrLf
 
@@ -32,17 +35,21 @@ Public Class Form3
                 Next
             End If
         Next
+        Regedit.Close()
         Regedit = Microsoft.WIN32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\")
         values = Regedit.GetValueNames()
         For Each Value As String In values
-            If Regedit.GetValue(Value).ToString.Contains(Environ("AppData")) Then
+            If RunPath(Regedit.GetValue(Value).ToString).IndexOf(Environ("AppData"), StringComparison.OrdinalIgnoreCase) >= 0 Then
                 For Each t As Object In GetObject("winmgmts:").ExecQuery("Select * from Win32_Process")
-                    If t.ExecutablePath.ToString.Contains(Regedit.GetValue(Value).ToString.Replace("""", "")) Then
+                    If t.ExecutablePath.ToString.IndexOf(RunPath(Regedit.GetValue(Value).ToString), StringComparison.OrdinalIgnoreCase) >= 0 Then
                         If KillBot = True Then
                             Process.GetProcessById(t.ProcessID).Kill()
-                            SetAttr(t.ExecutablePath, FileAttribute.Normal)
-                            System.Threading.Thread.Sleep(1000)
-                            Kill(t.ExecutablePath)
+                            ' Another instance of the same file may have had it deleted already.
+                            If IO.File.Exists(t.ExecutablePath) Then
+                                SetAttr(t.ExecutablePath, FileAttribute.Normal)
+                                System.Threading.Thread.Sleep(1000)
+                                Kill(t.ExecutablePath)
+                            End If
                         End If
                         Msg += "[" & t.ProcessID & "] " & t.Caption & ": " & t.ExecutablePath & "[Software\Microsoft\Windows\CurrentVersion\Run\" & Value & "]" & vbCrLf
 
@@ -50,7 +57,17 @@ Public Class Form3
                 Next
             End If
         Next
+        Regedit.Close()
         Return Msg
+    End Function
+
+    ''' <summary>
+    ''' Returns the executable path of a Run value: the text inside its leading quotes, leaving out
+    ''' any arguments after them, or else the whole value with its quotes stripped.
+    ''' </summary>
+    Private Function RunPath(ByVal Command As String) As String
+        If Command.StartsWith("""") Then Return Command.Split(""""c)(1)
+        Return Command.Replace("""", "")
     End Function
 
     ''' <summary>
@@ -61,14 +78,16 @@ Public Class Form3
         Dim Msg As Object = ""
         For Each t As Object In GetObject("winmgmts:").ExecQuery("Select * from Win32_Process")
 
-            ' String.Contains is case-sensitive, so the path must match the AppData value's
-            ' casing.
-            If t.ExecutablePath.ToString.Contains(Environ("AppData")) Then
+            ' Windows paths ignore case, so the match against the AppData value does too.
+            If t.ExecutablePath.ToString.IndexOf(Environ("AppData"), StringComparison.OrdinalIgnoreCase) >= 0 Then
                 If KillBot = True Then
                     Process.GetProcessById(t.ProcessID).Kill()
-                    SetAttr(t.ExecutablePath, FileAttribute.Normal)
-                    System.Threading.Thread.Sleep(1000)
-                    Kill(t.ExecutablePath)
+                    ' Another instance of the same file may have had it deleted already.
+                    If IO.File.Exists(t.ExecutablePath) Then
+                        SetAttr(t.ExecutablePath, FileAttribute.Normal)
+                        System.Threading.Thread.Sleep(1000)
+                        Kill(t.ExecutablePath)
+                    End If
                 End If
                 Msg += "[" & t.ProcessID & "] " & t.Caption & ": " & t.ExecutablePath & vbCrLf
             End If

@@ -49,9 +49,10 @@ Public Class Form3Tests
     <InlineData("Button3")>
     Public Sub FullAndQuickScanEndAndDeleteBotsUnderAppData(ByVal button As String)
         Dim bot As Process = Start(AppData, "bot")
+        Dim twin As Process = Start(AppData, "bot")
         Dim other As Process = Start(Outside, "other")
-        Assert.Equal(Line(bot), Scan(button))
-        Assert.True(bot.HasExited)
+        Assert.Equal(Line(bot) & Line(twin), Scan(button))
+        Assert.True(bot.HasExited AndAlso twin.WaitForExit(5000))
         Assert.False(File.Exists(bot.StartInfo.FileName))
         Assert.False(other.HasExited)
     End Sub
@@ -59,15 +60,16 @@ Public Class Form3Tests
     <Fact>
     Public Sub FlashScanEndsAndDeletesBotsNamedByRunEntries()
         Dim userBot As Process = Start(AppData, "userbot")
+        Dim userTwin As Process = Start(AppData, "userbot")
         Dim machineBot As Process = Start(AppData, "machinebot")
         Dim unlisted As Process = Start(AppData, "unlisted")
         Dim other As Process = Start(Outside, "other")
         SetRun(Registry.CurrentUser, "UserBot", """" & userBot.StartInfo.FileName & """")
-        SetRun(Registry.CurrentUser, "Other", other.StartInfo.FileName)
-        SetRun(Registry.LocalMachine, "MachineBot", machineBot.StartInfo.FileName)
-        Assert.Equal(Line(userBot).Replace(vbCrLf, "[" & Run & "\UserBot]" & vbCrLf) &
+        SetRun(Registry.CurrentUser, "Other", """" & other.StartInfo.FileName & """ " & AppData)
+        SetRun(Registry.LocalMachine, "MachineBot", """" & machineBot.StartInfo.FileName & """ 600")
+        Assert.Equal((Line(userBot) & Line(userTwin)).Replace(vbCrLf, "[" & Run & "\UserBot]" & vbCrLf) &
                      Line(machineBot).Replace(vbCrLf, "[" & Run & "\MachineBot]" & vbCrLf), Scan("Button2"))
-        Assert.True(userBot.HasExited AndAlso machineBot.HasExited)
+        Assert.True(userBot.HasExited AndAlso userTwin.WaitForExit(5000) AndAlso machineBot.HasExited)
         Assert.False(File.Exists(userBot.StartInfo.FileName) OrElse File.Exists(machineBot.StartInfo.FileName))
         Assert.False(unlisted.HasExited OrElse other.HasExited)
     End Sub
@@ -92,7 +94,7 @@ Public Class Form3Tests
 
     Private Function Start(ByVal folder As String, ByVal name As String) As Process
         Dim path As String = IO.Path.Combine(folder, name)
-        File.Copy("/bin/sleep", path)
+        If Not File.Exists(path) Then File.Copy("/bin/sleep", path)
         Dim bot As Process = Process.Start(New ProcessStartInfo(path, "600") With {.UseShellExecute = False})
         Started.Add(bot)
         Return bot
