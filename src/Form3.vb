@@ -1,4 +1,4 @@
-Imports Microsoft.WIN32
+Imports Microsoft.Win32
 
 Public Class Form3
     ''' <summary>
@@ -7,7 +7,7 @@ Public Class Form3
     ''' </summary>
     Public Function Startup(Optional ByVal KillBot As Boolean = False)
         Dim Msg As Object = ""
-        Dim Regedit As RegistryKey = Microsoft.WIN32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\")
+        Dim Regedit As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\")
         Dim values() As String = Regedit.GetValueNames()
         For Each Value As String In values
             If RunPath(Regedit.GetValue(Value).ToString).IndexOf(Environ("AppData"), StringComparison.OrdinalIgnoreCase) >= 0 Then
@@ -36,7 +36,7 @@ Public Class Form3
             End If
         Next
         Regedit.Close()
-        Regedit = Microsoft.WIN32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\")
+        Regedit = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\")
         values = Regedit.GetValueNames()
         For Each Value As String In values
             If RunPath(Regedit.GetValue(Value).ToString).IndexOf(Environ("AppData"), StringComparison.OrdinalIgnoreCase) >= 0 Then
